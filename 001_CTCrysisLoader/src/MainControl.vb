@@ -213,10 +213,10 @@ Public Class MainControl
         ' it. Two cuts drop the file name and its folder: C:\Games\Crysis\Bin32\Crysis.exe gives
         ' C:\Games\Crysis\Bin32, then C:\Games\Crysis. A path with fewer than two backslashes
         ' gives an index of -1, and Remove throws.
-        CrysisGameFolder = CrysisGameExe.LastIndexOf("\")
+        CrysisGameFolder = CrysisGameExe.LastIndexOf(IO.Path.DirectorySeparatorChar)
         CrysisGameFolder = CrysisGameExe.Remove(CrysisGameFolder, CrysisGameExe.Length - CrysisGameFolder)
         X = CrysisGameFolder
-        CrysisGameFolder = X.LastIndexOf("\")
+        CrysisGameFolder = X.LastIndexOf(IO.Path.DirectorySeparatorChar)
         CrysisGameFolder = X.Remove(CrysisGameFolder, X.Length - CrysisGameFolder)
 
         If My.Computer.FileSystem.DirectoryExists(CrysisGameFolder & "\" & "Bin64") Then

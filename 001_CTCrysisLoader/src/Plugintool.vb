@@ -217,7 +217,7 @@ Public Class Plugintool : Implements CTPlugin
                 sublen = FolderList(IntCountDir).length
 
                 'Going Until It Finds The Last "\"
-                icount = myfiles.LastIndexOf("\")
+                icount = myfiles.LastIndexOf(IO.Path.DirectorySeparatorChar)
 
                 'This Will Split The Folder Name Off The Path
                 myfiles = myfiles.Substring(icount + 1, FolderList(IntCountDir).length - icount - 1)
@@ -273,7 +273,7 @@ Public Class Plugintool : Implements CTPlugin
                 sublen = FolderList(IntCountDir).length
 
                 'Going Until It Finds The Last "\"
-                icount = myfiles.LastIndexOf("\")
+                icount = myfiles.LastIndexOf(IO.Path.DirectorySeparatorChar)
 
                 'This Will Split The Folder Name Off The Path
                 myfiles = myfiles.Substring(icount + 1, FolderList(IntCountDir).length - icount - 1)
@@ -324,7 +324,7 @@ Public Class Plugintool : Implements CTPlugin
                 sublen = FolderList(IntCountDir).length
 
                 'Going Until It Finds The Last "\"
-                icount = myfiles.LastIndexOf("\")
+                icount = myfiles.LastIndexOf(IO.Path.DirectorySeparatorChar)
 
                 'This Will Split The Folder Name Off The Path
                 myfiles = myfiles.Substring(icount + 1, FolderList(IntCountDir).length - icount - 1)
@@ -419,7 +419,7 @@ Public Class Plugintool : Implements CTPlugin
                 sublen = FolderList(IntCountDir).length
 
                 'Going Until It Finds The Last "\"
-                icount = myfiles.LastIndexOf("\")
+                icount = myfiles.LastIndexOf(IO.Path.DirectorySeparatorChar)
 
                 'This Will Split The Folder Name Off The Path
                 myfiles = myfiles.Substring(icount + 1, FolderList(IntCountDir).length - icount - 1)

@@ -240,7 +240,7 @@ Public Class MainControl
 
         '**************************************Manipulate the EXE and get the Folder locations************************************************************
         'Cut the exe name out of the string so we just have a path
-        CrysisWarheadGameFolder = CrysisWarheadGameExe.LastIndexOf("\")
+        CrysisWarheadGameFolder = CrysisWarheadGameExe.LastIndexOf(IO.Path.DirectorySeparatorChar)
         ' Cuts from the last backslash to the end to drop the file name, so
         ' "C:\Games\CW\Bin32\Crysis.exe" becomes "C:\Games\CW\Bin32".
         CrysisWarheadGameFolder = CrysisWarheadGameExe.Remove(CrysisWarheadGameFolder, CrysisWarheadGameExe.Length - CrysisWarheadGameFolder)
@@ -248,7 +248,7 @@ Public Class MainControl
         'Remove the \BIN64 or the \BIN32 or whatever so we have the path to the root
         Dim CrysisWarheadtempGameFolder As String = CrysisWarheadGameFolder
 
-        CrysisWarheadGameFolder = CrysisWarheadtempGameFolder.LastIndexOf("\")
+        CrysisWarheadGameFolder = CrysisWarheadtempGameFolder.LastIndexOf(IO.Path.DirectorySeparatorChar)
         ' A second cut drops one more folder, so "C:\Games\CW\Bin32" becomes "C:\Games\CW". The
         ' executable is therefore taken to sit exactly one folder below the game root.
         CrysisWarheadGameFolder = CrysisWarheadtempGameFolder.Remove(CrysisWarheadGameFolder, CrysisWarheadtempGameFolder.Length - CrysisWarheadGameFolder)

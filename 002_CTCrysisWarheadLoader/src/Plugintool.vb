@@ -155,7 +155,7 @@ Public Class Plugintool
                 Dim k As Integer = 0
                 Dim mapdir As String = folders(i)
                 Dim count2 As Integer = folders(i).length
-                k = mapdir.LastIndexOf("\")
+                k = mapdir.LastIndexOf(IO.Path.DirectorySeparatorChar)
                 ' Keeps the text after the last backslash. For "C:\Game\Levels\island", k is 14
                 ' and the name is "island". With no backslash, k is -1 and the whole path is kept.
                 ' A trailing backslash yields an empty name.
@@ -201,7 +201,7 @@ Public Class Plugintool
                 Dim k As Integer = 0
                 Dim mapdir As String = folders(i)
                 Dim count2 As Integer = folders(i).length
-                k = mapdir.LastIndexOf("\")
+                k = mapdir.LastIndexOf(IO.Path.DirectorySeparatorChar)
                 mapdir = mapdir.Substring(k + 1, folders(i).length - k - 1)
 
 
@@ -236,7 +236,7 @@ Public Class Plugintool
                 Dim k As Integer = 0
                 Dim mapdir As String = folders(i)
                 Dim count2 As Integer = folders(i).length
-                k = mapdir.LastIndexOf("\")
+                k = mapdir.LastIndexOf(IO.Path.DirectorySeparatorChar)
                 mapdir = mapdir.Substring(k + 1, folders(i).length - k - 1)
 
 
@@ -299,7 +299,7 @@ Public Class Plugintool
                 Dim k As Integer = 0
                 Dim mapdir As String = folders(i)
                 Dim count2 As Integer = folders(i).length
-                k = mapdir.LastIndexOf("\")
+                k = mapdir.LastIndexOf(IO.Path.DirectorySeparatorChar)
                 mapdir = mapdir.Substring(k + 1, folders(i).length - k - 1)
 
 

@@ -250,12 +250,12 @@ Public Class MainControl
 
         ' Strips the file name and then one more folder, so the exe must sit one level below the
         ' game folder. For example, C:\Games\FarCry\Bin32\FarCry.exe gives C:\Games\FarCry.
-        FarCryGameFolder = FarCryGameExe.LastIndexOf("\")
+        FarCryGameFolder = FarCryGameExe.LastIndexOf(IO.Path.DirectorySeparatorChar)
         FarCryGameFolder = FarCryGameExe.Remove( _
         CInt(FarCryGameFolder), _
         FarCryGameExe.Length - FarCryGameFolder)
         Dim tempstring As String = FarCryGameFolder
-        FarCryGameFolder = tempstring.LastIndexOf("\")
+        FarCryGameFolder = tempstring.LastIndexOf(IO.Path.DirectorySeparatorChar)
         FarCryGameFolder = tempstring.Remove( _
         CInt(FarCryGameFolder), _
         tempstring.Length - FarCryGameFolder)

@@ -189,7 +189,7 @@ Public Class Plugintool
                 lvln = 0
                 Dim M As String = Maps(X)
                 Dim Le As Integer = Maps(X).length
-                lvln = M.LastIndexOf("\")
+                lvln = M.LastIndexOf(IO.Path.DirectorySeparatorChar)
                 ' Keeps the part after the last backslash. For "C:\Games\Levels\Pier", the
                 ' length is 20 and the last "\" is at 15, so this is Substring(16, 4) =
                 ' "Pier". With no backslash, lvln is -1 and the whole string is kept.
@@ -285,7 +285,7 @@ Public Class Plugintool
                 lvln = 0
                 Dim M As String = Maps(X)
                 Dim Le As Integer = Maps(X).length
-                lvln = M.LastIndexOf("\")
+                lvln = M.LastIndexOf(IO.Path.DirectorySeparatorChar)
                 ' Same trim as in SinglePlayerMaps. Only the folder name after the last
                 ' backslash is kept.
                 M = M.Substring(lvln + 1, (Maps(X).length - lvln) - 1)
@@ -372,7 +372,7 @@ Public Class Plugintool
                 lvln = 0
                 Dim M As String = Maps(X)
                 Dim Le As Integer = Maps(X).length
-                lvln = M.LastIndexOf("\")
+                lvln = M.LastIndexOf(IO.Path.DirectorySeparatorChar)
                 M = M.Substring(lvln + 1, (Maps(X).length - lvln) - 1)
                 ReDim Preserve Records(UBound(Records) + 1)
                 Records(UBound(Records)) = M
@@ -456,7 +456,7 @@ Public Class Plugintool
                 lvln = 0
                 Dim M As String = Maps(X)
                 Dim Le As Integer = Maps(X).length
-                lvln = M.LastIndexOf("\")
+                lvln = M.LastIndexOf(IO.Path.DirectorySeparatorChar)
                 M = M.Substring(lvln + 1, (Maps(X).length - lvln) - 1)
                 ReDim Preserve Records(UBound(Records) + 1)
                 Records(UBound(Records)) = M
@@ -683,7 +683,7 @@ Public Class Plugintool
                 lvln = 0
                 Dim M As String = Maps(X)
                 Dim Le As Integer = Maps(X).length
-                lvln = M.LastIndexOf("\")
+                lvln = M.LastIndexOf(IO.Path.DirectorySeparatorChar)
                 M = M.Substring(lvln + 1, (Maps(X).length - lvln) - 1)
                 ReDim Preserve Records(UBound(Records) + 1)
                 Records(UBound(Records)) = M

@@ -19,8 +19,29 @@ Public MustInherit Class PanelTest
         Directory.CreateDirectory(GameFolder)
     End Sub
 
+    ' Makes folders under the game folder; each path has its parts split by "/".
+    Protected Sub MakeFolders(ByVal ParamArray Folders As String())
+        For Each Folder As String In Folders
+            Directory.CreateDirectory(Path.Combine(GameFolder, Folder))
+        Next
+    End Sub
+
+    ' Writes a key of the Game Settings section, as a panel does when it saves.
+    Protected Sub SetSetting(ByVal Key As String, ByVal Folder As String)
+        IniFile.WriteINIValue(Path.Combine(Configs, IniName), "Game Settings", Key, Folder)
+    End Sub
+
     Protected Function Setting(ByVal Section As String, ByVal Key As String) As String
         Return IniFile.GetINIValue(Path.Combine(Configs, IniName), Section, Key)
+    End Function
+
+    ' The names in a level or mod list after its empty slot 0, sorted: folders come in the file system's order.
+    Protected Shared Function Names(ByVal List As Array) As String()
+        Assert.Null(List.GetValue(0))
+        Dim Found(List.Length - 2) As String
+        Array.Copy(List, 1, Found, 0, Found.Length)
+        Array.Sort(Found)
+        Return Found
     End Function
 
     ' A new panel on a shown form, so that its Load reads the profile.
@@ -42,7 +63,23 @@ Public MustInherit Class PanelTest
         Assert.Equal(CStr(Screen.PrimaryScreen.Bounds.Height), Height.Text)
     End Sub
 
-    Public Sub Dispose() Implements IDisposable.Dispose
+    ' What choosing the executable <game>/Bin32/<exe> saves: the game folder, its Bin32, no Bin64, and a Mods folder
+    ' that it makes.
+    Protected Sub AssertGameFolders()
+        Assert.Equal(GameFolder, Setting("Game Settings", "GameFolder"))
+        Assert.Equal(GameFolder & "\Bin32", Setting("Game Settings", "Bin32Folder"))
+        Assert.Equal("None", Setting("Game Settings", "Bin64Folder"))
+        Assert.True(Directory.Exists(Path.Combine(GameFolder, "Mods")))
+        Assert.Equal(GameFolder & "\Mods", Setting("Game Settings", "Mods"))
+    End Sub
+
+    ' A profile, as a panel opened on it finds it, once the editor has been chosen.
+    Protected Sub AssertEditorSaved(ByVal Editor As String)
+        Assert.Equal(Editor, Setting("Game Settings", "EditorExeFile"))
+        Assert.Equal("Yes", Setting("Status", "EditorReady"))
+    End Sub
+
+    Public Overridable Sub Dispose() Implements IDisposable.Dispose
         For Each Host As Form In Forms
             Host.Dispose()
         Next
