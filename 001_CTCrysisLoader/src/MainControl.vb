@@ -255,7 +255,7 @@ Public Class MainControl
         Dim X As String = Nothing
 
         Try
-            X = IniFile.GetINIValue(Crysisini, "Command1", "OnOff")
+            X = IniFile.GetINIValue(Crysisini, "Command2", "OnOff")
         Catch ex As Exception
         End Try
 

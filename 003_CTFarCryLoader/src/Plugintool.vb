@@ -318,17 +318,16 @@ Public Class Plugintool
                     s = fs.ReadToEnd()
                     fs.Close()
                     s = s.ToUpper
-                    ' Order matters here. Assault sets the flag and a later FFA or TDM match
-                    ' clears it, so a level whose info names Assault and also FFA or TDM is
-                    ' left out of mode 1.
-                    If s.Contains("NAME=""ASSAULT") Then
-                        BadLevel = 1
-                    End If
                     If s.Contains("NAME=""FFA") Then
                         BadLevel = 0
                     End If
                     If s.Contains("NAME=""TDM") Then
                         BadLevel = 0
+                    End If
+                    ' The Assault check runs last, so any level naming Assault is listed in
+                    ' mode 1 whatever other modes it also names.
+                    If s.Contains("NAME=""ASSAULT") Then
+                        BadLevel = 1
                     End If
                     If BadLevel = 1 Then
                         ReDim Preserve ReturnVal(UBound(ReturnVal) + 1)

@@ -59,4 +59,25 @@ Public Class CrysisLoaderTests
         Open(Of MainControl)()
         AssertEditorSaved(Module1.CrysisEditorExe)
     End Sub
+
+    <Fact>
+    Public Sub SavedSettingsLoadAgain()
+        ChooseGame()
+        Dim Panel As MainControl = Open(Of MainControl)()
+        ChangeOptions(Panel.Devmode, Panel.FullScreen, Panel.DisplayInfo, Panel.CrysisWidth, Panel.CrysisHeight)
+        Panel.DX10.Checked = True
+        Panel.HDRRender.Checked = True
+        Panel.btnCrysisSave.PerformClick()
+        Assert.Equal("0", Setting("Command2", "OnOff"))
+        Assert.Equal("+r_Fullscreen 0", Setting("Command3", "Command"))
+        Assert.Equal("+r_displayinfo 1", Setting("Command4", "Command"))
+        Assert.Equal("+r_width 1280", Setting("Command5", "Command"))
+        Assert.Equal("+r_Height 720", Setting("Command6", "Command"))
+        Assert.Equal("-DX10", Setting("Command7", "Command"))
+        Assert.Equal("+r_hdrrendering 1", Setting("Command8", "Command"))
+        Panel = Open(Of MainControl)()
+        AssertChangedOptions(Panel.Devmode, Panel.FullScreen, Panel.DisplayInfo, Panel.CrysisWidth, Panel.CrysisHeight)
+        Assert.True(Panel.DX10.Checked)
+        Assert.True(Panel.HDRRender.Checked)
+    End Sub
 End Class

@@ -57,14 +57,15 @@ Public Class FarCryLoaderTests
         Dim Plugin As CTPlugin = New Plugintool()
         Assert.Null(Plugin.SPLevels)
         MakeFolders("Mods/tropic")
+        MakeLevel("siege", "Assault", "TDM")
         For Each Key As String In {"SPLevels", "MPLevelsMode1", "MPLevelsMode2", "MPLevelsMode3"}
             SetSetting(Key, Path.Combine(GameFolder, "Levels"))
         Next
         SetSetting("Mods", Path.Combine(GameFolder, "Mods"))
         Assert.Equal({"solo"}, Names(Plugin.SPLevels))
-        Assert.Equal({"assault"}, Names(Plugin.MPLevels1))
+        Assert.Equal({"assault", "siege"}, Names(Plugin.MPLevels1))
         Assert.Equal({"ffa"}, Names(Plugin.MPLevels2))
-        Assert.Equal({"tdm"}, Names(Plugin.MPLevels3))
+        Assert.Equal({"siege", "tdm"}, Names(Plugin.MPLevels3))
         Assert.Equal({"tropic"}, Names(Plugin.ModsLevels))
     End Sub
 
@@ -88,5 +89,20 @@ Public Class FarCryLoaderTests
         Panel.SaveFarCryini()
         Open(Of MainControl)()
         AssertEditorSaved(Module1.FarCryEditorExe)
+    End Sub
+
+    <Fact>
+    Public Sub SavedSettingsLoadAgain()
+        ChooseGame()
+        Dim Panel As MainControl = Open(Of MainControl)()
+        ChangeOptions(Panel.Devmode, Panel.FullScreen, Panel.DisplayInfo, Panel.FarCryWidth, Panel.FarCryHeight)
+        Panel.Save.PerformClick()
+        Assert.Equal("0", Setting("Command1", "OnOff"))
+        Assert.Equal("""r_Fullscreen 0""", Setting("Command2", "Command"))
+        Assert.Equal("""r_Displayinfo 1""", Setting("Command3", "Command"))
+        Assert.Equal("""r_Width 1280""", Setting("Command4", "Command"))
+        Assert.Equal("""r_Height 720""", Setting("Command5", "Command"))
+        Panel = Open(Of MainControl)()
+        AssertChangedOptions(Panel.Devmode, Panel.FullScreen, Panel.DisplayInfo, Panel.FarCryWidth, Panel.FarCryHeight)
     End Sub
 End Class

@@ -79,6 +79,23 @@ Public MustInherit Class PanelTest
         Assert.Equal("Yes", Setting("Status", "EditorReady"))
     End Sub
 
+    ' Sets the options that every panel has away from their defaults.
+    Protected Shared Sub ChangeOptions(ByVal Devmode As CheckBox, ByVal FullScreen As CheckBox, ByVal DisplayInfo As CheckBox, ByVal Width As TextBox, ByVal Height As TextBox)
+        Devmode.Checked = False
+        FullScreen.Checked = False
+        DisplayInfo.Checked = True
+        Width.Text = "1280"
+        Height.Text = "720"
+    End Sub
+
+    Protected Shared Sub AssertChangedOptions(ByVal Devmode As CheckBox, ByVal FullScreen As CheckBox, ByVal DisplayInfo As CheckBox, ByVal Width As TextBox, ByVal Height As TextBox)
+        Assert.False(Devmode.Checked)
+        Assert.False(FullScreen.Checked)
+        Assert.True(DisplayInfo.Checked)
+        Assert.Equal("1280", Width.Text)
+        Assert.Equal("720", Height.Text)
+    End Sub
+
     Public Overridable Sub Dispose() Implements IDisposable.Dispose
         For Each Host As Form In Forms
             Host.Dispose()
