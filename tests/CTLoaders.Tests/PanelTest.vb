@@ -8,7 +8,7 @@ Public MustInherit Class PanelTest
     Implements IDisposable
 
     Protected ReadOnly Configs As String = Path.Combine(Application.StartupPath, "Game Configs")
-    Protected ReadOnly GameFolder As String = Path.Combine(Path.GetTempPath(), "CTLoaders.Tests", Guid.NewGuid().ToString("N"))
+    Protected ReadOnly GameFolder As String = Path.Combine(Path.GetTempPath(), "CTLoaders.Tests." & Guid.NewGuid().ToString("N"))
     Private ReadOnly MadeConfigs As Boolean = Not Directory.Exists(Configs)
     Private ReadOnly IniName As String
     Private ReadOnly Forms As New List(Of Form)
