@@ -212,7 +212,9 @@ Public Class MainControl
         ' CrysisGameFolder first holds the index of the last backslash and then the path cut at
         ' it. Two cuts drop the file name and its folder: C:\Games\Crysis\Bin32\Crysis.exe gives
         ' C:\Games\Crysis\Bin32, then C:\Games\Crysis. A path with fewer than two backslashes
-        ' gives an index of -1, and Remove throws.
+        ' gives an index of -1, and Remove throws. With no game executable chosen yet no folder is
+        ' worked out, so an editor picked first is still saved.
+        If CrysisGameExe = Nothing Then Return Nothing
         CrysisGameFolder = CrysisGameExe.LastIndexOf(IO.Path.DirectorySeparatorChar)
         CrysisGameFolder = CrysisGameExe.Remove(CrysisGameFolder, CrysisGameExe.Length - CrysisGameFolder)
         X = CrysisGameFolder
@@ -420,6 +422,9 @@ Public Class MainControl
             lblEditorInstall.Text = CrysisEditorExe
             lblEditorInstall.ForeColor = Color.Green
 
+        Else
+            ' A cancelled dialog saves nothing and leaves EditorReady as it was.
+            Return Nothing
         End If
         SaveCrysisini()
         IniFile.WriteINIValue(Crysisini, "Status", "EditorReady", "Yes")

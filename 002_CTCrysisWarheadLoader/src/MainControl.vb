@@ -239,6 +239,9 @@ Public Class MainControl
     Function GetCrysisWarheadFolders()
 
         '**************************************Manipulate the EXE and get the Folder locations************************************************************
+        'With no game exe chosen yet there is no folder to work out, so an editor picked first is still saved
+        If CrysisWarheadGameExe = Nothing Then Exit Function
+
         'Cut the exe name out of the string so we just have a path
         CrysisWarheadGameFolder = CrysisWarheadGameExe.LastIndexOf(IO.Path.DirectorySeparatorChar)
         ' Cuts from the last backslash to the end to drop the file name, so
@@ -484,6 +487,9 @@ Public Class MainControl
             lblEditorInstall.Text = CrysisWarheadEditorExe
             lblEditorInstall.ForeColor = Color.Green
 
+        Else
+            'User cancelled out, so nothing is saved and EditorReady stays as it was
+            Exit Function
         End If
 
         SaveCrysisWarheadini()

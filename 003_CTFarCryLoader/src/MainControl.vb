@@ -249,7 +249,9 @@ Public Class MainControl
     Function GetFarCryFolders()
 
         ' Strips the file name and then one more folder, so the exe must sit one level below the
-        ' game folder. For example, C:\Games\FarCry\Bin32\FarCry.exe gives C:\Games\FarCry.
+        ' game folder. For example, C:\Games\FarCry\Bin32\FarCry.exe gives C:\Games\FarCry. With no
+        ' game exe chosen yet no folder is worked out, so an editor picked first is still saved.
+        If FarCryGameExe = Nothing Then Return Nothing
         FarCryGameFolder = FarCryGameExe.LastIndexOf(IO.Path.DirectorySeparatorChar)
         FarCryGameFolder = FarCryGameExe.Remove( _
         CInt(FarCryGameFolder), _

@@ -573,6 +573,7 @@ Public Class Plugintool
 
         'Create the ZipInputStream.
         Dim zs As New ZipInputStream(File.OpenRead(ZipFileName))
+        Try
 
         'Lets create an entry.
         Dim theEntry As ZipEntry = zs.GetNextEntry()
@@ -627,6 +628,7 @@ Public Class Plugintool
             Dim data(2048) As Byte
 
             'Start extracting.
+            Try
             While (True)
                 ' GetNextEntry stopped on the matching entry, so Read returns only that
                 ' entry's bytes. It gives 0 at the entry's end, which ends the loop.
@@ -638,12 +640,19 @@ Public Class Plugintool
                 End If
             End While
 
+            Finally
             streamWriter.Close()    'Close extracted file.
+            End Try
+        ElseIf File.Exists(DestFolder & FileToExtract) Then
+            ' When the entry is not found, any older copy in DestFolder is removed, so a caller
+            ' never reads another zip's file.
+            File.Delete(DestFolder & FileToExtract)
         End If
 
-        ' When the entry is not found, no file is written and any older copy in DestFolder
-        ' stays as it was.
+        ' The zip is closed even when a read above throws.
+        Finally
         zs.Close()    'Close the zip.
+        End Try
     End Sub
 #End Region
 

@@ -44,14 +44,27 @@ Public Class CrysisWarheadLoaderTests
         Assert.Equal({"airfield"}, Names(New Plugintool().SPLevels))
     End Sub
 
-    <Fact>
-    Public Sub ChoosingTheEditorExecutableSavesIt()
-        Dim Panel As MainControl = ChooseGame()
+    ' What GetEditorEXE does once its dialog returns the editor, and the profile that a panel then opens on.
+    Private Sub ChooseEditor(ByVal Panel As MainControl)
         Module1.CrysisWarheadEditorExe = Path.Combine(GameFolder, "Bin32", "Editor.exe")
         Panel.lblEditorInstall.Text = Module1.CrysisWarheadEditorExe
         Panel.SaveCrysisWarheadini()
         Open(Of MainControl)()
         AssertEditorSaved(Module1.CrysisWarheadEditorExe)
+    End Sub
+
+    <Fact>
+    Public Sub ChoosingTheEditorExecutableSavesIt()
+        ChooseEditor(ChooseGame())
+    End Sub
+
+    <Fact>
+    Public Sub ChoosingTheEditorBeforeTheGameSavesIt()
+        Dim Panel As MainControl = Open(Of MainControl)()
+        ClickAndCancel(Panel.btnFindEditorexe)
+        Assert.Equal("No", Setting("Status", "EditorReady"))
+        ChooseEditor(Panel)
+        Assert.Equal("No", Setting("Status", "GameReady"))
     End Sub
 
     <Fact>

@@ -81,14 +81,25 @@ Public Class FarCryLoaderTests
         Assert.Equal({"solo"}, Names(New Plugintool().SPLevels))
     End Sub
 
-    <Fact>
-    Public Sub ChoosingTheEditorExecutableSavesIt()
-        Dim Panel As MainControl = ChooseGame()
+    ' What GetEditorEXE does once its dialog returns the editor, and the profile that a panel then opens on.
+    Private Sub ChooseEditor(ByVal Panel As MainControl)
         Module1.FarCryEditorExe = Path.Combine(GameFolder, "Bin32", "Editor.exe")
         Panel.lblEditorInstall.Text = Module1.FarCryEditorExe
         Panel.SaveFarCryini()
         Open(Of MainControl)()
         AssertEditorSaved(Module1.FarCryEditorExe)
+    End Sub
+
+    <Fact>
+    Public Sub ChoosingTheEditorExecutableSavesIt()
+        ChooseEditor(ChooseGame())
+    End Sub
+
+    <Fact>
+    Public Sub ChoosingTheEditorBeforeTheGameSavesIt()
+        Dim Panel As MainControl = Open(Of MainControl)()
+        ChooseEditor(Panel)
+        Assert.Equal("No", Setting("Status", "GameReady"))
     End Sub
 
     <Fact>

@@ -79,6 +79,22 @@ Public MustInherit Class PanelTest
         Assert.Equal("Yes", Setting("Status", "EditorReady"))
     End Sub
 
+    ' Clicks a button that shows a file dialog, and cancels the dialog once it is up, as a user does.
+    Protected Shared Sub ClickAndCancel(ByVal Find As Button)
+        Dim Closer As New Windows.Forms.Timer With {.Interval = 200}
+        AddHandler Closer.Tick, Sub()
+                                    For Each Shown As Form In Application.OpenForms
+                                        If Shown.Modal Then
+                                            Shown.DialogResult = DialogResult.Cancel
+                                            Exit For
+                                        End If
+                                    Next
+                                End Sub
+        Closer.Start()
+        Find.PerformClick()
+        Closer.Dispose()
+    End Sub
+
     ' Sets the options that every panel has away from their defaults.
     Protected Shared Sub ChangeOptions(ByVal Devmode As CheckBox, ByVal FullScreen As CheckBox, ByVal DisplayInfo As CheckBox, ByVal Width As TextBox, ByVal Height As TextBox)
         Devmode.Checked = False
