@@ -119,11 +119,11 @@ Public Class Plugintool
         Get
             ' This order matches MPLevels1 to MPLevels3. Mode 1 keeps Assault levels, mode 2
             ' keeps FFA and mode 3 keeps TDM.
-            Dim pause(2) As String 'Increase dimension as required.
-            pause(0) = "Assault"
-            pause(1) = "FFA"
-            pause(2) = "TDM"
-            Return pause
+            Dim Mode(2) As String 'Increase dimension as required.
+            Mode(0) = "Assault"
+            Mode(1) = "FFA"
+            Mode(2) = "TDM"
+            Return Mode
         End Get
     End Property
 
@@ -188,7 +188,6 @@ Public Class Plugintool
             If Maps(X) IsNot Nothing Then
                 lvln = 0
                 Dim M As String = Maps(X)
-                Dim Le As Integer = Maps(X).length
                 lvln = M.LastIndexOf(IO.Path.DirectorySeparatorChar)
                 ' Keeps the part after the last backslash. For "C:\Games\Levels\Pier", the
                 ' length is 20 and the last "\" is at 15, so this is Substring(16, 4) =
@@ -214,11 +213,7 @@ Public Class Plugintool
             ' holding only its empty first slot. The caller then returns a one-element array
             ' of Nothing, not Nothing.
             For Each FoundFolder In System.IO.Directory.GetDirectories(RootDirectory)
-                Dim ns As New System.IO.StringWriter
                 BadLevel = 0
-                Try
-                Catch ex As Exception
-                End Try
                 Try
                     ' levelinfo.xml has no subfolder, so Extract does not create CryToolsTemp.
                     ' That folder must already exist, or File.Create throws and every level is
@@ -284,7 +279,6 @@ Public Class Plugintool
             If Maps(X) IsNot Nothing Then
                 lvln = 0
                 Dim M As String = Maps(X)
-                Dim Le As Integer = Maps(X).length
                 lvln = M.LastIndexOf(IO.Path.DirectorySeparatorChar)
                 ' Same trim as in SinglePlayerMaps. Only the folder name after the last
                 ' backslash is kept.
@@ -306,11 +300,7 @@ Public Class Plugintool
             Dim FoundFolder As String
             Dim BadLevel As Integer
             For Each FoundFolder In System.IO.Directory.GetDirectories(RootDirectory)
-                Dim ns As New System.IO.StringWriter
                 BadLevel = 0
-                Try
-                Catch ex As Exception
-                End Try
                 Try
                     Extract(FoundFolder & "\level.pak", "levelinfo.xml", CryToolsTemp)
                     Dim fs As System.IO.StreamReader = New System.IO.StreamReader(CryToolsTemp & "\levelinfo.xml")
@@ -370,7 +360,6 @@ Public Class Plugintool
             If Maps(X) IsNot Nothing Then
                 lvln = 0
                 Dim M As String = Maps(X)
-                Dim Le As Integer = Maps(X).length
                 lvln = M.LastIndexOf(IO.Path.DirectorySeparatorChar)
                 M = M.Substring(lvln + 1, (Maps(X).length - lvln) - 1)
                 ReDim Preserve Records(UBound(Records) + 1)
@@ -390,11 +379,7 @@ Public Class Plugintool
             Dim FoundFolder As String
             Dim BadLevel As Integer
             For Each FoundFolder In System.IO.Directory.GetDirectories(RootDirectory)
-                Dim ns As New System.IO.StringWriter
                 BadLevel = 0
-                Try
-                Catch ex As Exception
-                End Try
                 Try
                     Extract(FoundFolder & "\level.pak", "levelinfo.xml", CryToolsTemp)
                     Dim fs As System.IO.StreamReader = New System.IO.StreamReader(CryToolsTemp & "\levelinfo.xml")
@@ -454,7 +439,6 @@ Public Class Plugintool
             If Maps(X) IsNot Nothing Then
                 lvln = 0
                 Dim M As String = Maps(X)
-                Dim Le As Integer = Maps(X).length
                 lvln = M.LastIndexOf(IO.Path.DirectorySeparatorChar)
                 M = M.Substring(lvln + 1, (Maps(X).length - lvln) - 1)
                 ReDim Preserve Records(UBound(Records) + 1)
@@ -474,11 +458,7 @@ Public Class Plugintool
             Dim FoundFolder As String
             Dim BadLevel As Integer
             For Each FoundFolder In System.IO.Directory.GetDirectories(RootDirectory)
-                Dim ns As New System.IO.StringWriter
                 BadLevel = 0
-                Try
-                Catch ex As Exception
-                End Try
                 Try
                     Extract(FoundFolder & "\level.pak", "levelinfo.xml", CryToolsTemp)
                     Dim fs As System.IO.StreamReader = New System.IO.StreamReader(CryToolsTemp & "\levelinfo.xml")
@@ -531,9 +511,7 @@ Public Class Plugintool
     'Image for the game in being used by Loader Form.
     'Loads the plugin dll Picture resource.
     Public Function GetMyImage() As Image
-        Dim pause As Image
-        pause = My.Resources.Game
-        Return pause
+        Return My.Resources.Game
     End Function
 
     'Core script Variables dont edit.--------------------------------------------------------------------------------------------
@@ -625,7 +603,7 @@ Public Class Plugintool
             Dim BufferSize As Int32 = 2048
             ' VB sizes arrays by upper bound, so this buffer holds 2049 bytes, and each Read
             ' asks for up to data.Length.
-            Dim data(2048) As Byte
+            Dim data(BufferSize) As Byte
 
             'Start extracting.
             Try
@@ -690,7 +668,6 @@ Public Class Plugintool
             If Maps(X) IsNot Nothing Then
                 lvln = 0
                 Dim M As String = Maps(X)
-                Dim Le As Integer = Maps(X).length
                 lvln = M.LastIndexOf(IO.Path.DirectorySeparatorChar)
                 M = M.Substring(lvln + 1, (Maps(X).length - lvln) - 1)
                 ReDim Preserve Records(UBound(Records) + 1)
