@@ -208,13 +208,11 @@ Public Class Plugintool : Implements CTPlugin
         For IntCountDir = 0 To FolderList.Length - 1
             Dim icount As Integer
             Dim myfiles As String
-            Dim sublen As Integer
             ' Null entries from the folder search are skipped and take no slot.
             If Not FolderList(IntCountDir) Is Nothing Then
 
                 icount = 0
-                myfiles = CType(FolderList(IntCountDir), String)
-                sublen = FolderList(IntCountDir).length
+                myfiles = FolderList(IntCountDir)
 
                 'Going Until It Finds The Last "\"
                 icount = myfiles.LastIndexOf(IO.Path.DirectorySeparatorChar)
@@ -260,17 +258,15 @@ Public Class Plugintool : Implements CTPlugin
 
         FolderList = FileDirSearch.GetFoldersInDirectory(CrysisFolder)
         IntCountDir = 0
-        Dim SPLevels(0) As String
+        Dim MPLevels(0) As String
 
         For IntCountDir = 0 To FolderList.Length - 1
             Dim icount As Integer
             Dim myfiles As String
-            Dim sublen As Integer
             If Not FolderList(IntCountDir) Is Nothing Then
 
                 icount = 0
-                myfiles = CType(FolderList(IntCountDir), String)
-                sublen = FolderList(IntCountDir).length
+                myfiles = FolderList(IntCountDir)
 
                 'Going Until It Finds The Last "\"
                 icount = myfiles.LastIndexOf(IO.Path.DirectorySeparatorChar)
@@ -278,13 +274,13 @@ Public Class Plugintool : Implements CTPlugin
                 'This Will Split The Folder Name Off The Path
                 myfiles = myfiles.Substring(icount + 1, FolderList(IntCountDir).length - icount - 1)
 
-                ReDim Preserve SPLevels(UBound(SPLevels) + 1)
-                SPLevels(UBound(SPLevels)) = myfiles
+                ReDim Preserve MPLevels(UBound(MPLevels) + 1)
+                MPLevels(UBound(MPLevels)) = myfiles
 
             End If
         Next
 
-        Return SPLevels
+        Return MPLevels
     End Function
     '===================================================================================================
     'This Will Get All Levels in Your Multiplayer Mode 2 Folder
@@ -311,17 +307,15 @@ Public Class Plugintool : Implements CTPlugin
 
         FolderList = FileDirSearch.GetFoldersInDirectory(CrysisFolder)
         IntCountDir = 0
-        Dim SPLevels(0) As String
+        Dim MPLevels(0) As String
 
         For IntCountDir = 0 To FolderList.Length - 1
             Dim icount As Integer
             Dim myfiles As String
-            Dim sublen As Integer
             If Not FolderList(IntCountDir) Is Nothing Then
 
                 icount = 0
-                myfiles = CType(FolderList(IntCountDir), String)
-                sublen = FolderList(IntCountDir).length
+                myfiles = FolderList(IntCountDir)
 
                 'Going Until It Finds The Last "\"
                 icount = myfiles.LastIndexOf(IO.Path.DirectorySeparatorChar)
@@ -329,13 +323,13 @@ Public Class Plugintool : Implements CTPlugin
                 'This Will Split The Folder Name Off The Path
                 myfiles = myfiles.Substring(icount + 1, FolderList(IntCountDir).length - icount - 1)
 
-                ReDim Preserve SPLevels(UBound(SPLevels) + 1)
-                SPLevels(UBound(SPLevels)) = myfiles
+                ReDim Preserve MPLevels(UBound(MPLevels) + 1)
+                MPLevels(UBound(MPLevels)) = myfiles
 
             End If
         Next
 
-        Return SPLevels
+        Return MPLevels
     End Function
 
 
@@ -369,8 +363,7 @@ Public Class Plugintool : Implements CTPlugin
 
     Public Function GetMyImage() As System.Drawing.Image
 
-        Dim MyImage As System.Drawing.Image = My.Resources.Game
-        Return MyImage
+        Return My.Resources.Game
 
     End Function
 
@@ -406,17 +399,15 @@ Public Class Plugintool : Implements CTPlugin
 
         FolderList = FileDirSearch.GetFoldersInDirectory(CrysisFolder)
         IntCountDir = 0
-        Dim SPLevels(0) As String
+        Dim Mods(0) As String
 
         For IntCountDir = 0 To FolderList.Length - 1
             Dim icount As Integer
             Dim myfiles As String
-            Dim sublen As Integer
             If Not FolderList(IntCountDir) Is Nothing Then
 
                 icount = 0
-                myfiles = CType(FolderList(IntCountDir), String)
-                sublen = FolderList(IntCountDir).length
+                myfiles = FolderList(IntCountDir)
 
                 'Going Until It Finds The Last "\"
                 icount = myfiles.LastIndexOf(IO.Path.DirectorySeparatorChar)
@@ -424,13 +415,13 @@ Public Class Plugintool : Implements CTPlugin
                 'This Will Split The Folder Name Off The Path
                 myfiles = myfiles.Substring(icount + 1, FolderList(IntCountDir).length - icount - 1)
 
-                ReDim Preserve SPLevels(UBound(SPLevels) + 1)
-                SPLevels(UBound(SPLevels)) = myfiles
+                ReDim Preserve Mods(UBound(Mods) + 1)
+                Mods(UBound(Mods)) = myfiles
 
             End If
         Next
 
-        Return SPLevels
+        Return Mods
     End Function
 #End Region
 
