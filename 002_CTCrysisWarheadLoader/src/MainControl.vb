@@ -309,7 +309,6 @@ Public Class MainControl
         'Devmode
         'We need to load the ini and set the checkbox
         Dim strCheck As String = Nothing
-        strCheck = Nothing
         Try
             strCheck = IniFile.GetINIValue(CrysisWarheadini, "Command2", "OnOff")
         Catch ex As Exception

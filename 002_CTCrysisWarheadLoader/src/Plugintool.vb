@@ -154,7 +154,6 @@ Public Class Plugintool
 
                 Dim k As Integer = 0
                 Dim mapdir As String = folders(i)
-                Dim count2 As Integer = folders(i).length
                 k = mapdir.LastIndexOf(IO.Path.DirectorySeparatorChar)
                 ' Keeps the text after the last backslash. For "C:\Game\Levels\island", k is 14
                 ' and the name is "island". With no backslash, k is -1 and the whole path is kept.
@@ -200,7 +199,6 @@ Public Class Plugintool
 
                 Dim k As Integer = 0
                 Dim mapdir As String = folders(i)
-                Dim count2 As Integer = folders(i).length
                 k = mapdir.LastIndexOf(IO.Path.DirectorySeparatorChar)
                 mapdir = mapdir.Substring(k + 1, folders(i).length - k - 1)
 
@@ -217,16 +215,16 @@ Public Class Plugintool
     Public Function GetMPLevels2() As Array
 
         Dim filePath As String = Application.StartupPath & "\Game Configs\" & IniFileName
-        Dim varMPFolderMaps1 As String = vbNullString
+        Dim varMPFolderMaps2 As String = vbNullString
         Try
-            varMPFolderMaps1 = IniFile.GetINIValue(filePath, "Game Settings", "MPLevelsMode2")
+            varMPFolderMaps2 = IniFile.GetINIValue(filePath, "Game Settings", "MPLevelsMode2")
         Catch ex As Exception
 
         End Try
-        If varMPFolderMaps1 = vbNullString Then
+        If varMPFolderMaps2 = vbNullString Then
             Return Nothing
         End If
-        Dim folders As Array = GetFoldersInDirectory(varMPFolderMaps1)
+        Dim folders As Array = GetFoldersInDirectory(varMPFolderMaps2)
         Dim i As Integer = 0
         Dim mymaps(0) As String
         For i = 0 To folders.Length - 1
@@ -235,7 +233,6 @@ Public Class Plugintool
 
                 Dim k As Integer = 0
                 Dim mapdir As String = folders(i)
-                Dim count2 As Integer = folders(i).length
                 k = mapdir.LastIndexOf(IO.Path.DirectorySeparatorChar)
                 mapdir = mapdir.Substring(k + 1, folders(i).length - k - 1)
 
@@ -269,8 +266,7 @@ Public Class Plugintool
         End Get
     End Property
     Public Function GetMyImage() As Image
-        Dim gameImage As Image = My.Resources.Game
-        Return gameImage
+        Return My.Resources.Game
     End Function
     Public ReadOnly Property ModsLevels() As Array Implements CryTools.Interfaces.CTPlugin.ModsLevels
         Get
@@ -298,7 +294,6 @@ Public Class Plugintool
 
                 Dim k As Integer = 0
                 Dim mapdir As String = folders(i)
-                Dim count2 As Integer = folders(i).length
                 k = mapdir.LastIndexOf(IO.Path.DirectorySeparatorChar)
                 mapdir = mapdir.Substring(k + 1, folders(i).length - k - 1)
 
