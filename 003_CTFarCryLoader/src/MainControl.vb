@@ -254,12 +254,12 @@ Public Class MainControl
         If FarCryGameExe = Nothing Then Return Nothing
         FarCryGameFolder = FarCryGameExe.LastIndexOf(IO.Path.DirectorySeparatorChar)
         FarCryGameFolder = FarCryGameExe.Remove( _
-        CInt(FarCryGameFolder), _
+        FarCryGameFolder, _
         FarCryGameExe.Length - FarCryGameFolder)
         Dim tempstring As String = FarCryGameFolder
         FarCryGameFolder = tempstring.LastIndexOf(IO.Path.DirectorySeparatorChar)
         FarCryGameFolder = tempstring.Remove( _
-        CInt(FarCryGameFolder), _
+        FarCryGameFolder, _
         tempstring.Length - FarCryGameFolder)
         ' A missing Bin64 or Bin32 folder is recorded as the literal text None, not left empty.
         If My.Computer.FileSystem.DirectoryExists( _
